@@ -61,6 +61,90 @@ Public Class frmSetting
         AddHandler Me.Load, AddressOf frmSetting_Load
     End Sub
 
+    Private Sub frmSetting_Load(sender As Object, e As EventArgs)
+        Dim i As Integer
+        Dim y As Integer
+
+        '設定ファイルの読み込み
+        If ReadSetting() = GenericResult.Failed Then
+            MsgBox(INIT_FILE_READ_ERR_MSG & vbCrLf & INIT_FILE_READ_ERR_DETAIL_MSG, MsgBoxStyle.Critical, INIT_FILE)
+            Me.Close()
+            Return
+        End If
+
+        '参加者の入力欄(No.・氏名・所属・Key・ハンデを１行に並べる)
+        ReDim lblNo(CONTROL_MAX_COUNT)
+        ReDim cboUser(CONTROL_MAX_COUNT)
+        ReDim fxlBelong(CONTROL_MAX_COUNT)
+        ReDim cboUKey(CONTROL_MAX_COUNT)
+        ReDim cboHandi(CONTROL_MAX_COUNT)
+        For i = 0 To CONTROL_MAX_COUNT
+            y = 52 + i * 22
+            lblNo(i) = New Label With {.Text = (i + 1).ToString, .TextAlign = ContentAlignment.MiddleRight, .Location = New Point(10, y), .Size = New Size(30, 20)}
+            cboUser(i) = New ComboBox With {.Name = "cboUser" & i, .Location = New Point(45, y), .Size = New Size(160, 20), .MaxLength = 20}
+            fxlBelong(i) = New FlexLabel With {.Location = New Point(210, y), .Size = New Size(150, 20), .MaxLength = 20}
+            cboUKey(i) = New ComboBox With {.Name = "cboUKey" & i, .Location = New Point(365, y), .Size = New Size(75, 20), .DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed}
+            cboHandi(i) = New ComboBox With {.Name = "cboHandi" & i, .Location = New Point(445, y), .Size = New Size(78, 20), .DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed}
+            pnlSet.Controls.AddRange({lblNo(i), cboUser(i), fxlBelong(i), cboUKey(i), cboHandi(i)})
+
+            With cboUser(i)
+                .DataSource = New DataView(dtMember)
+                .DisplayMember = "Name"
+                .ValueMember = "Belong"
+                AddHandler .TextChanged, AddressOf cboUser_TextChanged
+                AddHandler .SelectedValueChanged, AddressOf cboUser_SelectedValueChanged
+                AddHandler .Leave, AddressOf cboUser_Leave
+            End With
+            With cboUKey(i)
+                .Items.AddRange(KeyChara)
+                AddHandler .DrawItem, AddressOf ComboDrawItem
+                AddHandler .KeyDown, AddressOf cboUKey_KeyDown
+                AddHandler .KeyPress, AddressOf cboUKey_KeyPress
+            End With
+            With cboHandi(i)
+                .Items.AddRange(strHandi)
+                AddHandler .DrawItem, AddressOf ComboDrawItem
+            End With
+        Next
+
+        'パネルをタブページの背景にして描画先を用意する
+        With pnlSet
+            .Location = New Point(0, 0)
+            .Size = TabPage1.ClientSize
+            .SendToBack()
+            canvas = New Bitmap(.Width, .Height)
+            .BackgroundImage = canvas
+        End With
+        g = Graphics.FromImage(canvas)
+        g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
+        Pp = New Pen(Color.RoyalBlue)
+        rAngle = Rectangle.Union(chkBelongShow.Bounds, Rectangle.Union(txtBelong.Bounds, lblBelong.Bounds))
+        rAngle.Inflate(2, 2)
+        DrawPanel()
+
+        '参加人数(最小値を上げると３行目以降が使用不可になる)
+        nudNinZuu.Maximum = CONTROL_MAX_COUNT + 1
+        nudNinZuu.Minimum = 2
+
+        '保存された設定を画面に表示する
+        With cboColorSample
+            .DataSource = dtColorSet
+            .DisplayMember = "Name"
+            .SelectedIndex = gColorSample
+        End With
+        GetFontList()
+        If lstFontList.Items.Contains(gFontName) Then lstFontList.SelectedItem = gFontName
+        chkShadow.Checked = gIsShadow
+        If gIsForcusH Then optFocusH.Checked = True Else optFocusV.Checked = True
+        txtBelong.Text = gBelong
+        chkBelongShow.Checked = gIsBelongShow
+        chkToolTip.Checked = gIsToolTipShow
+        chkBuzzNothing.Checked = gFastBuzzNothing
+        ToolTipShowChange()
+
+        IsFormLoadEnd = True
+    End Sub
+
     Private Sub frmSetting_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         nudNinZuu.Focus()
     End Sub

@@ -121,6 +121,16 @@ Public Class frmVersionInfo
     '*  終了状態:                       実行時間
     '*  0:                              約x00ms
     '-
+    Private Sub frmVersionInfo_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+
+        '左ボタンが押されている場合
+        If (e.Button And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+            'マウスが押された位置を記憶する
+            mousePoint = New Point(e.X, e.Y)
+        End If
+
+    End Sub     ' frmVersionInfo_MouseDown
+
     Private Sub frmVersionInfo_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
         '左ボタンが押されている場合
