@@ -378,7 +378,6 @@ Public Class frmMain
             End With
         Next
         PlayerTimer = Nothing
-        Me.Dispose()
     End Sub
     Private Sub Timer_Tick(sender As Object, e As EventArgs)
         ' Timers were created in mm order, so a timer's position is its player's mm index.
