@@ -4,11 +4,14 @@ Imports Button
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Reaches the forms' private members, pumps their messages and answers their message boxes.
+''' Reaches the forms' private members, pumps their messages and answers their modal windows.
 ''' </summary>
 Module Helpers
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Declare Function dup Lib "libc" (fd As Integer) As Integer
+    Private Declare Function dup2 Lib "libc" (fd As Integer, fd2 As Integer) As Integer
 
     Function Field(target As Object, name As String) As Object
         Return target.GetType().GetField(name, Flags).GetValue(target)
@@ -18,42 +21,67 @@ Module Helpers
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function
 
-    Sub Pump()
-        For i As Integer = 1 To 20
+    Sub Pump(Optional ms As Integer = 100)
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Do
             Application.DoEvents()
             Threading.Thread.Sleep(5)
-        Next
+        Loop While Now < until
     End Sub
 
     ''' <summary>
-    ''' A new empty working folder, where the program reads and writes init.xml; the globals go
-    ''' back to their first values.
+    ''' A new empty working folder, where the program reads and writes init.xml, with the globals
+    ''' back at their first values. Returns the path of init.xml there.
     ''' </summary>
     Function NewFolder() As String
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            f.Dispose()
+        Next
         Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(dir)
         Environment.CurrentDirectory = dir
         gBackColor = Color.Black : gForeColor = Color.White : gShadowColor = Color.DimGray
         gIsShadow = True : gColorSample = 0 : gFontName = "ＭＳ ゴシック" : gBelong = "所属"
         gIsForcusH = True : gIsBelongShow = True : gIsToolTipShow = True : gFastBuzzNothing = False
-        Return dir
+        Return Path.Combine(dir, "init.xml")
     End Function
 
+    ''' <summary>The settings screen as the program makes it, shown.</summary>
+    Function ShowSetting() As frmSetting
+        Dim f As frmSetting = Button.My.MyProject.Forms.frmSetting
+        f.Show()
+        Pump()
+        Return f
+    End Function
+
+    Function Rows(f As frmSetting, name As String) As Object()
+        Return CType(Field(f, name), Object())
+    End Function
+
+    ''' <summary>Fills the first rows with names and keys (KeyChara labels).</summary>
+    Sub FillRows(f As frmSetting, names As String(), keys As String())
+        f.nudNinZuu.Value = names.Length
+        For i As Integer = 0 To names.Length - 1
+            CType(Rows(f, "cboUser")(i), ComboBox).Text = names(i)
+            CType(Rows(f, "cboUKey")(i), ComboBox).SelectedItem = keys(i)
+        Next
+    End Sub
+
     ''' <summary>
-    ''' Runs action; the first modal window that opens meanwhile is closed (with result) and its
-    ''' caption and text are returned, or Nothing when none opened.
+    ''' Runs action; the first new modal window that opens meanwhile is given to handle, or else
+    ''' closed. Returns its caption and text ("caption|text"), or Nothing when none opened.
     ''' </summary>
-    Function Answer(action As Action, Optional result As DialogResult = DialogResult.OK) As String
+    Function WhileModal(action As Action, Optional handle As Action(Of Form) = Nothing) As String
         Dim seen As String = Nothing
         Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim tm As New Timer With {.Interval = 50}
+        Dim tm As New Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                    If Not before.Contains(f) AndAlso f.Modal Then
+                                    If Not before.Contains(f) AndAlso f.Visible Then
                                         tm.Stop()
-                                        seen = f.Text & "|" & DialogText(f)
-                                        f.DialogResult = result
-                                        f.Close()
+                                        Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", Flags)
+                                        seen = f.Text & "|" & If(fi Is Nothing, "", CStr(fi.GetValue(f)))
+                                        If handle Is Nothing Then f.Close() Else handle(f)
                                         Exit For
                                     End If
                                 Next
@@ -65,9 +93,19 @@ Module Helpers
         Return seen
     End Function
 
-    Private Function DialogText(f As Form) As String
-        Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", Flags)
-        Return If(fi Is Nothing, "", CStr(fi.GetValue(f)))
+    ''' <summary>What native code wrote to standard error (the winmm stand-in) while action ran.</summary>
+    Function Stderr(action As Action) As String
+        Dim file As String = Path.GetTempFileName()
+        Dim saved As Integer = dup(2)
+        Using fs As New FileStream(file, FileMode.Create)
+            dup2(fs.SafeFileHandle.DangerousGetHandle().ToInt32(), 2)
+            Try
+                action()
+            Finally
+                dup2(saved, 2)
+            End Try
+        End Using
+        Return IO.File.ReadAllText(file)
     End Function
 
 End Module
