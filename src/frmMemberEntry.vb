@@ -155,6 +155,9 @@ Public Class frmMemberEntry
             idx = cel.RowIndex
             ' Skips a selection whose index is past the table, such as the grid's new-row line.
             If dtEntryMember.Rows.Count > 0 AndAlso idx < dtEntryMember.Rows.Count Then
+                ' The current cell is dropped first: Mono's grid otherwise keeps a current cell with
+                ' no column after the last row goes, and the next move or undo throws.
+                dgvMember.CurrentCell = Nothing
                 dtEntryMember.Rows.RemoveAt(idx)
             End If
         Next
@@ -188,10 +191,10 @@ Public Class frmMemberEntry
     End Sub
 
     Private Sub btnUndo_Click(sender As Object, e As System.EventArgs) Handles btnUndo.Click
-        ' Copying again keeps the snapshot intact for later undos; the grid must be rebound to the
-        ' new table.
+        ' Copying again keeps the snapshot intact for later undos; the grid is bound to the new
+        ' table as at load, which also names its new columns again.
         dtEntryMember = dtBuckUp.Copy()
-        dgvMember.DataSource = dtEntryMember
+        frmMemberEntry_Load(Me, EventArgs.Empty)
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean

@@ -40,11 +40,25 @@ Module Helpers
         Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(dir)
         Environment.CurrentDirectory = dir
+        ResetGlobals()
+        Return Path.Combine(dir, "init.xml")
+    End Function
+
+    Sub ResetGlobals()
         gBackColor = Color.Black : gForeColor = Color.White : gShadowColor = Color.DimGray
         gIsShadow = True : gColorSample = 0 : gFontName = "ＭＳ ゴシック" : gBelong = "所属"
         gIsForcusH = True : gIsBelongShow = True : gIsToolTipShow = True : gFastBuzzNothing = False
-        Return Path.Combine(dir, "init.xml")
-    End Function
+    End Sub
+
+    ''' <summary>Writes init.xml with the five default colour sets, the Setting row and members.</summary>
+    Sub WriteInit(file As String, setting As String, Optional members As String = "")
+        Dim sets As String = ""
+        For Each c As String() In {({"標準", "#000000", "#FFFFFF", "#696969"}), ({"オレンジ", "#221100", "#FFBB33", "#FF6600"}),
+                                   ({"紫", "#110022", "#9966FF", "#3300FF"}), ({"緑", "#000022", "#00CC00", "#004400"}), ({"カスタム", "", "", ""})}
+            sets &= String.Format("<ColorSet><Name>{0}</Name><BackColor>{1}</BackColor><ForeColor>{2}</ForeColor><ShadowColor>{3}</ShadowColor></ColorSet>", c)
+        Next
+        IO.File.WriteAllText(file, "<root>" & sets & "<Setting>" & setting & "</Setting>" & members & "</root>")
+    End Sub
 
     ''' <summary>The settings screen as the program makes it, shown.</summary>
     Function ShowSetting() As frmSetting
@@ -73,11 +87,11 @@ Module Helpers
     ''' </summary>
     Function WhileModal(action As Action, Optional handle As Action(Of Form) = Nothing) As String
         Dim seen As String = Nothing
-        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible))
         Dim tm As New Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                    If Not before.Contains(f) AndAlso f.Visible Then
+                                    If Not before.Contains(f) AndAlso f.Modal Then
                                         tm.Stop()
                                         Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", Flags)
                                         seen = f.Text & "|" & If(fi Is Nothing, "", CStr(fi.GetValue(f)))
