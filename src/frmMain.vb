@@ -133,6 +133,9 @@ Public Class frmMain
 
         Jyun = 0
         WindowState = Windows.Forms.FormWindowState.Maximized
+        ' Mono maximizes only later, through the window manager, and not at all without one, so
+        ' the screen's size is taken now for the drawing below.
+        Bounds = Screen.FromControl(Me).Bounds
         '$"Variables Set"$
         pn = New Pen(gShadowColor, 1)
         br = New SolidBrush(gBackColor)
