@@ -116,6 +116,7 @@ Public Class frmSetting
             .BackgroundImage = canvas
         End With
         g = Graphics.FromImage(canvas)
+        ' The panel colour is transparent; copying it, not blending it, is what wipes the focus box.
         g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
         Pp = New Pen(Color.RoyalBlue)
         rAngle = Rectangle.Union(chkBelongShow.Bounds, Rectangle.Union(txtBelong.Bounds, lblBelong.Bounds))
