@@ -5,8 +5,8 @@ Public Class BuzzTests
     ''' <summary>Opens the buzz screen from the settings screen with these players.</summary>
     Private Shared Function OpenBuzz(f As frmSetting, names As String(), keys As String(), Optional handicap As String = "") As frmMain
         FillRows(f, names, keys)
-        CType(Rows(f, "cboHandi")(0), ComboBox).SelectedItem = handicap
-        CType(Rows(f, "fxlBelong")(0), FlexLabel).Text = "X組"
+        Combo(f, "cboHandi", 0).SelectedItem = handicap
+        Group(f, 0).Text = "X組"
         f.MenuItemButton.PerformClick()
         Pump()
         Return Button.My.MyProject.Forms.frmMain

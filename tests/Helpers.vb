@@ -68,16 +68,21 @@ Module Helpers
         Return f
     End Function
 
-    Function Rows(f As frmSetting, name As String) As Object()
-        Return CType(Field(f, name), Object())
+    ''' <summary>Row i's combo of the array name (cboUser, cboUKey or cboHandi).</summary>
+    Function Combo(f As frmSetting, name As String, i As Integer) As ComboBox
+        Return CType(CType(Field(f, name), Object())(i), ComboBox)
+    End Function
+
+    Function Group(f As frmSetting, i As Integer) As FlexLabel
+        Return CType(CType(Field(f, "fxlBelong"), Object())(i), FlexLabel)
     End Function
 
     ''' <summary>Fills the first rows with names and keys (KeyChara labels).</summary>
     Sub FillRows(f As frmSetting, names As String(), keys As String())
         f.nudNinZuu.Value = names.Length
         For i As Integer = 0 To names.Length - 1
-            CType(Rows(f, "cboUser")(i), ComboBox).Text = names(i)
-            CType(Rows(f, "cboUKey")(i), ComboBox).SelectedItem = keys(i)
+            Combo(f, "cboUser", i).Text = names(i)
+            Combo(f, "cboUKey", i).SelectedItem = keys(i)
         Next
     End Sub
 

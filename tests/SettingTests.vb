@@ -5,14 +5,6 @@ Public Class SettingTests
     Private Const Saved As String = "<Color>3</Color><Font>Nothing Such</Font><Shadow>0</Shadow><Focus>V</Focus><Belong>チーム</Belong><BelongShow>0</BelongShow><ToolTipShow>0</ToolTipShow><FastBuzzNothing>1</FastBuzzNothing>"
     Private Const Members As String = "<Member><Name>Alice</Name><Belong>A組</Belong></Member><Member><Name>Bob</Name><Belong>B組</Belong></Member>"
 
-    Private Shared Function Combo(f As frmSetting, name As String, i As Integer) As ComboBox
-        Return CType(Rows(f, name)(i), ComboBox)
-    End Function
-
-    Private Shared Function Group(f As frmSetting, i As Integer) As FlexLabel
-        Return CType(Rows(f, "fxlBelong")(i), FlexLabel)
-    End Function
-
     <Fact>
     Sub SavedInitXmlIsShown()
         WriteInit(NewFolder(), Saved, Members)
