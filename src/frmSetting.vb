@@ -741,7 +741,7 @@ Public Class frmSetting
                 ' keeps fixed-pitch fonts.
                 If newGraphics.MeasureString("I", fnt) = newGraphics.MeasureString("W", fnt) AndAlso _
                     newGraphics.MeasureString("i", fnt) = newGraphics.MeasureString("-", fnt) Then
-                    sb.AppendLine(family.Name)
+                    sb.Append(family.Name).Append(vbCrLf)
                 End If
             End If
         Next

@@ -168,14 +168,26 @@ Public Class SettingTests
         f.cboColorSample.SelectedIndex = 4
         Assert.Equal(ColorTranslator.FromHtml("#221100"), gBackColor)
         Assert.NotNull(WhileModal(Sub() Invoke(f.picBackColor, "OnClick", EventArgs.Empty)))
-        Dim fonts As String() = f.lstFontList.Items.Cast(Of String).ToArray()
-        Assert.NotEmpty(fonts)
-        Assert.DoesNotContain("DejaVu Sans", fonts)
-        Assert.DoesNotContain("Noto Sans CJK JP", fonts)
-        f.lstFontList.SelectedIndex = 0
-        Assert.Equal(fonts(0), gFontName)
         f.chkShadow.Checked = False
         Assert.False(gIsShadow)
+    End Sub
+
+    <Fact>
+    Sub FontListHoldsEachFixedPitchFontAndSaveWritesTheChosenName()
+        Dim initXml As String = NewFolder()
+        Dim f As frmSetting = ShowSetting()
+        Dim fonts As String() = f.lstFontList.Items.Cast(Of String).ToArray()
+        Assert.True(fonts.Length > 1)
+        Assert.DoesNotContain(fonts, Function(n) n.Contains(vbLf) OrElse n.Contains(vbCr))
+        Assert.DoesNotContain("DejaVu Sans", fonts)
+        Assert.DoesNotContain("Noto Sans CJK JP", fonts)
+        Dim sample As Image = f.picColorSample.Image
+        f.lstFontList.SelectedIndex = 1
+        Assert.NotSame(sample, f.picColorSample.Image)
+        f.MenuItemSave.PerformClick()
+        Dim ds As New DataSet
+        ds.ReadXml(initXml)
+        Assert.Equal(fonts(1), ds.Tables("Setting").Rows(0)("Font"))
     End Sub
 
     <Fact>
