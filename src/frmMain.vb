@@ -49,6 +49,7 @@ Public Class frmMain
     ''' before its last move.
     ''' </summary>
     Private jk(1) As Integer
+    Private EnterKey As Keys = Keys.Enter
 
 
     Private m_picHeight, m_picMargin, m_JyunWidth As Integer
@@ -105,8 +106,10 @@ Public Class frmMain
                 DrawCursor(1)
             Case Else
                 Dim Q As Q_member
+                ' Both Enter keys arrive here as Enter; the key-down told them apart.
+                Dim KeyCode As Keys = If(e.KeyCode = Keys.Enter, EnterKey, e.KeyCode)
                 For Each Q In mm
-                    If e.KeyCode = CType(Q.Key, Keys) AndAlso Not Q.Push Then
+                    If KeyCode = CType(Q.Key, Keys) AndAlso Not Q.Push Then
                         If Jyun < m_PlayerCount Then
                             If mm(Q.index).Handicap = 0 Then
                                 ButtonPut(Q.index)
@@ -127,6 +130,15 @@ Public Class frmMain
                 Next
         End Select
     End Sub
+
+    ''' <summary>
+    ''' Records which Enter key went down: Keys.Enter for the main one, Keys.Separator ("NumEnt")
+    ''' for the keypad one, as the settings screen maps them.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, keyData As System.Windows.Forms.Keys) As Boolean
+        If msg.Msg = &H100 AndAlso keyData = Keys.Enter Then EnterKey = If(IsMainEnter(msg), Keys.Enter, Keys.Separator)
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Pi As Integer

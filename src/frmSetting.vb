@@ -514,19 +514,8 @@ Public Class frmSetting
 
         Select Case keyData
             Case Keys.Enter
-                ' ToInt32 throws in a 64-bit process when the value does not fit, so the 64-bit
-                ' path masks the Int64 value instead. Mono's X11 driver sets bit 24 for both Enter
-                ' keys and puts the X key code in bits 16 to 23, 104 for the keypad Enter.
-                If Type.GetType("Mono.Runtime") IsNot Nothing Then
-                    IsNumEnter = (((msg.LParam.ToInt64() >> 16) And &HFF) <> 104)
-                ElseIf IntPtr.Size = 4 Then
-                    ' Bit 24 of a WM_KEYDOWN LParam (16777216, &H1000000) is the extended-key
-                    ' flag. It is set for the keypad Enter and clear for the main Enter key.
-                    ' IsNumEnter ends up True only when the flag is clear.
-                    IsNumEnter = ((msg.LParam.ToInt32() And 16777216) = 0)
-                Else
-                    IsNumEnter = ((msg.LParam.ToInt64() And 16777216) = 0)
-                End If
+                ' IsNumEnter ends up True only for the main Enter key.
+                IsNumEnter = IsMainEnter(msg)
         End Select
 
         Return MyBase.ProcessCmdKey(msg, keyData)

@@ -74,6 +74,19 @@ Public Class BuzzTests
     End Sub
 
     <Fact>
+    Sub EachEnterKeyBuzzesItsOwnPlayer()
+        NewFolder()
+        Dim m As frmMain = OpenBuzz(ShowSetting(), {"Alice", "Bob"}, {"NumEnt", "Enter"})
+        ' Mono's WM_KEYDOWN lParam for the keypad Enter, then for the main Enter; the key comes up as Enter.
+        For Each lParam As Integer In {&H41680001, &H41240001}
+            Invoke(m, "ProcessCmdKey", Message.Create(m.Handle, &H100, New IntPtr(13), New IntPtr(lParam)), Keys.Enter)
+            Press(m, Keys.Enter)
+        Next
+        Assert.Equal({"Alice", "Bob"}, Enumerable.Range(1, 2).Select(Function(i) Row(m, i, "Name")))
+        m.Close()
+    End Sub
+
+    <Fact>
     Sub NoBuzzSoundOptionSilencesThePress()
         NewFolder()
         Dim f As frmSetting = ShowSetting()
