@@ -22,7 +22,7 @@ Partial Class frmMemberEntry
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.dgvMember = New System.Windows.Forms.DataGridView()
+        Me.dgvMember = New MemberGridView()
         Me.btnUp = New System.Windows.Forms.Button()
         Me.btnDown = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
@@ -124,7 +124,7 @@ Partial Class frmMemberEntry
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents dgvMember As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvMember As MemberGridView
     Friend WithEvents btnUp As System.Windows.Forms.Button
     Friend WithEvents btnDown As System.Windows.Forms.Button
     Friend WithEvents btnClose As System.Windows.Forms.Button

@@ -258,6 +258,36 @@ Public Class SettingTests
     End Sub
 
     <Fact>
+    Sub MembersTypedIntoTheNewRowLineReachTheTable()
+        NewFolder()
+        Dim f As frmSetting = ShowSetting()
+        Dim names = Function() dtEntryMember.Rows.Cast(Of DataRow).Select(Function(r) r("Name").ToString & "/" & r("Belong").ToString).ToArray()
+        WhileModal(Sub() f.MenuItemMember.PerformClick(),
+                   Sub(d)
+                       Dim m As frmMemberEntry = CType(d, frmMemberEntry)
+                       ' Each key goes to the grid as a user's does: the first starts the edit on the * line.
+                       Dim typeIn = Sub(column As Integer, row As Integer, text As String)
+                                        m.dgvMember.CurrentCell = m.dgvMember(column, row)
+                                        For Each c As Char In text
+                                            Invoke(m.dgvMember, "ProcessKeyEventArgs", Message.Create(m.dgvMember.Handle, &H100, New IntPtr(AscW(Char.ToUpper(c))), IntPtr.Zero))
+                                            Invoke(m.dgvMember, "ProcessKeyEventArgs", Message.Create(m.dgvMember.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero))
+                                        Next
+                                        m.dgvMember.EndEdit()
+                                    End Sub
+                       typeIn(0, 0, "Ann")
+                       typeIn(0, m.dgvMember.NewRowIndex, "Ben")
+                       typeIn(1, 0, "A1")
+                       typeIn(0, m.dgvMember.NewRowIndex, "Cy")
+                       Assert.Equal({"Ann/A1", "Ben/", "Cy/"}, names())
+                       m.btnUndo.PerformClick()
+                       Assert.Empty(names())
+                       typeIn(0, m.dgvMember.NewRowIndex, "Dan")
+                       m.btnClose.PerformClick()
+                   End Sub)
+        Assert.Equal({"", "Dan"}, Combo(f, "cboUser", 0).Items.Cast(Of DataRowView).Select(Function(r) r("Name").ToString))
+    End Sub
+
+    <Fact>
     Sub BuzzScreenOpensOnlyWithCompleteDistinctRows()
         NewFolder()
         Dim f As frmSetting = ShowSetting()
