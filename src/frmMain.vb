@@ -180,7 +180,7 @@ Public Class frmMain
 
         '$"タイトル"$
 
-        m_TitleHeight = m_h \ 7 * 1.5
+        m_TitleHeight = (m_h \ 7) * 1.5
         m_picHeight = (m_h - m_TitleHeight) \ 5
         m_NameAreaTop = m_TitleHeight + 1
         m_NameAreaHeight = m_h - m_TitleHeight

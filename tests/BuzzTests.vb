@@ -49,7 +49,11 @@ Public Class BuzzTests
         Dim nameHeading As New Rectangle(rankW + 2, 0, rankW * 3, titleH - 2)
         Assert.True(Inked(canvas, New Rectangle(0, 0, rankW - 1, titleH - 2)))
         Assert.True(Inked(canvas, nameHeading))
-        Assert.True(Inked(CType(Field(m, "canvasT"), Bitmap), New Rectangle(2, 0, rankW * 2, titleH - 2)))
+        Dim timeCanvas As Bitmap = CType(Field(m, "canvasT"), Bitmap)
+        Assert.True(Inked(timeCanvas, New Rectangle(2, 0, rankW * 2, titleH - 2)))
+        ' The Time heading stands whole in the heading row: nothing at its top edge or below the line.
+        Assert.False(Inked(timeCanvas, New Rectangle(2, 0, timeCanvas.Width - 2, 1)))
+        Assert.False(Inked(timeCanvas, New Rectangle(2, titleH + 1, timeCanvas.Width - 2, CInt(Field(m, "m_picHeight")))))
         Dim withGroup As String = String.Join(",", Enumerable.Range(nameHeading.Left, nameHeading.Width).Select(Function(x) canvas.GetPixel(x, titleH \ 4).ToArgb()))
         Press(m, Keys.Escape)
         f.chkBelongShow.Checked = False
