@@ -176,8 +176,13 @@ Public Class frmVersionInfo
         'アプリケーションを関連付けられたウェブブラウザで開く
         'ウェブブラウザなどをユーザーが使うように設定している場合は、その設定したアプリケーションが起動する
         llbURL.LinkVisited = True
-        ' The label text itself is the target, so it must stay a full URL.
-        System.Diagnostics.Process.Start(llbURL.Text)
+        ' The label text itself is the target, so it must stay a full URL. Mono's shell-execute
+        ' cannot open it, so under Mono xdg-open is handed the URL instead.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            System.Diagnostics.Process.Start("xdg-open", llbURL.Text)
+        Else
+            System.Diagnostics.Process.Start(llbURL.Text)
+        End If
 
     End Sub        ' llbURL_LinkClicked
     '-

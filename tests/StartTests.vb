@@ -51,4 +51,32 @@ Public Class StartTests
         Assert.True(closed)
     End Sub
 
+    <Fact>
+    Sub AboutLinkHandsItsTextToXdgOpen()
+        ' An xdg-open first on PATH that writes its argument to a file.
+        Dim dir As String = Path.GetDirectoryName(NewFolder())
+        Dim got As String = Path.Combine(dir, "url")
+        IO.File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & got & """" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim f As frmSetting = ShowSetting()
+        Dim link As LinkLabel = Nothing
+        WhileModal(Sub() f.MenuItemVersion.PerformClick(),
+                   Sub(v)
+                       link = v.Controls.OfType(Of LinkLabel).Single()
+                       Try
+                           Invoke(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
+                       Catch ex As Exception
+                           ' Mono's shell-execute throws; the window is still closed and the file checked below.
+                       End Try
+                       v.Close()
+                   End Sub)
+        Dim until As Date = Now.AddSeconds(5)
+        Do Until IO.File.Exists(got) OrElse Now > until
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.True(link.LinkVisited)
+        Assert.Equal(link.Text, IO.File.ReadAllText(got).Trim())
+    End Sub
+
 End Class
