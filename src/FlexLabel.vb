@@ -55,7 +55,9 @@ Public Class FlexLabel
                 If (.BorderStyle = Windows.Forms.BorderStyle.FixedSingle) Then
                     ' Width - 1 and Height - 1 keep the right and bottom edges inside the client
                     ' area.
-                    .CreateGraphics.DrawRectangle(myPen, myRec.X, myRec.Y, myRec.Width - 1, myRec.Height - 1)
+                    Using gr As Graphics = .CreateGraphics
+                        gr.DrawRectangle(myPen, myRec.X, myRec.Y, myRec.Width - 1, myRec.Height - 1)
+                    End Using
                 End If
             End With
         Finally

@@ -54,8 +54,10 @@ Module declaration
 
         ' Removes the character just before the cursor, one at a time, and measures again, since
         ' each may be one or two bytes. Example: "あいう" (6 bytes), limit 4, cursor 3 gives "あい"
-        ' with cursor 2.
+        ' with cursor 2. With the cursor at the start, as after setting Text, the last character
+        ' goes instead.
         Do While (byteLen > pMaxlength)
+            If pIndex = 0 Then pIndex = pValue.Length
             pIndex = pIndex - 1
             pValue = pValue.Remove(pIndex, 1)
             byteLen = GetByteTextLength(pValue)

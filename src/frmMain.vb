@@ -72,13 +72,14 @@ Public Class frmMain
     Private br As SolidBrush
 
     ''' <summary>
-    ''' The sounds play asynchronously from memory, so these buffers are held in fields for the life
-    ''' of the form.
+    ''' The sounds play asynchronously from memory, so these buffers are held in fields, and pinned
+    ''' in SoundPins so that they do not move while a sound plays, for the life of the form.
     ''' </summary>
     Private SoundBuffer1(My.Resources.Se1.Length) As Byte
     Private SoundBuffer2(My.Resources.Se2.Length) As Byte
     Private SoundBuffer3(My.Resources.Se3.Length) As Byte
     Private SoundBuffer4(My.Resources.Se4.Length) As Byte
+    Private SoundPins As Runtime.InteropServices.GCHandle()
 
 
     Private Sub frmMain_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
@@ -200,6 +201,7 @@ Public Class frmMain
         My.Resources.Se2.Read(SoundBuffer2, 0, SoundBuffer2.Length)
         My.Resources.Se3.Read(SoundBuffer3, 0, SoundBuffer3.Length)
         My.Resources.Se4.Read(SoundBuffer4, 0, SoundBuffer4.Length)
+        SoundPins = {SoundBuffer1, SoundBuffer2, SoundBuffer3, SoundBuffer4}.Select(Function(b) Runtime.InteropServices.GCHandle.Alloc(b, Runtime.InteropServices.GCHandleType.Pinned)).ToArray()
 
 
         '表示人数は最大5人
@@ -287,6 +289,7 @@ Public Class frmMain
         End With
         DrawMaru(cursor_bmp, New Point(0, 0), m_picHeight - 1)
         DrawBatsu(cursor_bmp, New Point(m_picHeight, 0), m_picHeight - 1)
+        cursor_bmp.Dispose()
 
         CursorBmp = New Bitmap(m_picHeight \ 5, m_picHeight \ 5)
         cursor_bmp = Graphics.FromImage(CursorBmp)
@@ -382,6 +385,11 @@ Public Class frmMain
         canvasT.Dispose()
         KekkaBmp.Dispose()
         CursorBmp.Dispose()
+        gNb.Dispose()
+        NameBackUpBmp.Dispose()
+        For Each pin As Runtime.InteropServices.GCHandle In SoundPins
+            pin.Free()
+        Next
 
         sw.Stop()
         Dim tm As System.Windows.Forms.Timer
@@ -577,9 +585,11 @@ Public Class frmMain
         Dim Rct2 As Rectangle = New Rectangle(1, m_NameAreaTop, m_TimeWidth, m_NameAreaHeight)
         Dim Ir, pFl As Integer
 
-        ' Push is reset so every player can buzz in the next round.
+        ' Push is reset, and a delay still running is stopped, so every player can buzz in the
+        ' next round and no press of this round enters it.
         For Ir = 0 To mm.Count - 1
             mm(Ir).Push = False
+            PlayerTimer(Ir).Stop()
         Next
         ' Scores are added before ReDim wipes qo. Buzzers left unjudged score nothing.
         For pFl = 1 To 5

@@ -130,9 +130,9 @@ Public Class frmMemberEntry
         For Each cel As DataGridViewCell In dgvMember.SelectedCells
             idx = cel.RowIndex
             With dtEntryMember
-                ' And binds tighter than Or, so this reads (up and not first row) or (down and not
-                ' last row).
-                If pUpDown < 0 And idx > 0 Or pUpDown > 0 And idx < .Rows.Count - 1 Then
+                ' And binds tighter than Or, so this reads (up and neither the first row nor the
+                ' new-row line) or (down and not last row).
+                If pUpDown < 0 And idx > 0 And idx < .Rows.Count Or pUpDown > 0 And idx < .Rows.Count - 1 Then
                     ' Row values are swapped, not the DataRow objects, then the current cell
                     ' follows the moved values.
                     Dim Row1 As Object() = .Rows(idx).ItemArray

@@ -153,6 +153,7 @@ Public Class frmSetting
     Private Sub DrawPanel()
         With pnlSet
             g.Clear(.BackColor)
+            If fnt IsNot Nothing Then fnt.Dispose()
             fnt = New Font(.Font.Name, .Font.Size, FontStyle.Regular, GraphicsUnit.Point)
 
             ' Column headings sit at y 34, each at the X of the first row's control below it. The
@@ -212,6 +213,7 @@ Public Class frmSetting
 
         ' Disabled combos draw nothing for the item.
         If cboX.Enabled = False Then
+            sf.Dispose()
             Return
         End If
         Dim drawText As String
@@ -232,7 +234,10 @@ Public Class frmSetting
             drawText = cboX.Text
         End If
         e.DrawBackground()
-        e.Graphics.DrawString(drawText, e.Font, New SolidBrush(e.ForeColor), drawX, e.Bounds.Y, sf)
+        Using brItem As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(drawText, e.Font, brItem, drawX, e.Bounds.Y, sf)
+        End Using
+        sf.Dispose()
         e.DrawFocusRectangle()
     End Sub
 
@@ -576,7 +581,9 @@ Public Class frmSetting
         pnlSet.Invalidate(rAngle)
     End Sub
     Private Sub chkBelongShow_Leave(sender As Object, e As EventArgs) Handles chkBelongShow.Leave, txtBelong.Leave
-        g.FillRectangle(New SolidBrush(pnlSet.BackColor), rAngle)
+        Using brPanel As New SolidBrush(pnlSet.BackColor)
+            g.FillRectangle(brPanel, rAngle)
+        End Using
         pnlSet.Invalidate(rAngle)
     End Sub
     Private Sub txtBelong_TextChanged(sender As Object, e As EventArgs) Handles txtBelong.TextChanged
@@ -708,6 +715,7 @@ Public Class frmSetting
 
         fnt.Dispose()
         newGraphics.Dispose()
+        If picColorSample.Image IsNot Nothing Then picColorSample.Image.Dispose()
         picColorSample.Image = newImage
     End Sub
 
@@ -732,8 +740,12 @@ Public Class frmSetting
                     newGraphics.MeasureString("i", fnt) = newGraphics.MeasureString("-", fnt) Then
                     sb.Append(family.Name).Append(vbCrLf)
                 End If
+                fnt.Dispose()
             End If
         Next
+        newGraphics.Dispose()
+        newImage.Dispose()
+        fonts.Dispose()
 
         If sb.Length > 0 Then
             ' Drops the last line break so Split yields no empty trailing entry.
@@ -860,10 +872,16 @@ Public Class frmSetting
         Dim dr As DataRow
         Dim ds As New DataSet
         ' Settings are merged into the file as it is on disk, not into the tables this form holds.
-        ' A missing file throws here.
-        Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(ConfigFileName, New System.Xml.XmlReaderSettings With {.DtdProcessing = System.Xml.DtdProcessing.Prohibit})
-            ds.ReadXml(reader)
-        End Using
+        ' A missing file is written anew from the colour sets this form holds.
+        If IO.File.Exists(ConfigFileName) Then
+            Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(ConfigFileName, New System.Xml.XmlReaderSettings With {.DtdProcessing = System.Xml.DtdProcessing.Prohibit})
+                ds.ReadXml(reader)
+            End Using
+        Else
+            ds.DataSetName = "root"
+            ds.Tables.Add(dtColorSet.Copy())
+            ds.Tables.Add("Setting").Rows.Add()
+        End If
 
         If cboColorSample.Text = "カスタム" Then
             ' Only the row named "カスタム" is rewritten, so the preset colour sets in the file never
@@ -921,10 +939,9 @@ Public Class frmSetting
         End Try
 
         Try
-            ' A failed write is ignored and no message is shown.
             ds.WriteXml(ConfigFileName)
         Catch ex As Exception
-
+            MsgBox(String.Format(INIT_FILE_WRITE_ERR_MSG, "") & vbCrLf & FILE_EXEC_FOLDER_MSG, MsgBoxStyle.Critical, "エラー")
         End Try
 
     End Sub

@@ -251,6 +251,7 @@ Public Class frmVersionInfo
         Dim ff() As FontFamily
 
         ff = ifc.Families
+        ifc.Dispose()
 
         ' The outer loop runs over the requested names, so the caller's order decides the
         ' preference, not the order of the installed collection.

@@ -83,6 +83,9 @@ Public Class SettingTests
         Group(f, 1).SelectionStart = 10
         Group(f, 1).SelectedText = "y"
         Assert.Equal(New String("あ"c, 10), Group(f, 1).Text)
+        ' Text set with the caret at the start is cut at its end.
+        Group(f, 1).Text = New String("あ"c, 10) & "い"
+        Assert.Equal(New String("あ"c, 10), Group(f, 1).Text)
     End Sub
 
     <Fact>
@@ -206,6 +209,8 @@ Public Class SettingTests
         f.chkBelongShow.Checked = False
         f.chkToolTip.Checked = False
         f.chkBuzzNothing.Checked = True
+        ' A file deleted since the start is written anew.
+        IO.File.Delete(initXml)
         f.MenuItemSave.PerformClick()
         f.Close()
         ResetGlobals()
@@ -236,6 +241,9 @@ Public Class SettingTests
                        m.btnUp.PerformClick()
                        m.dgvMember.CurrentCell = m.dgvMember(0, 2)
                        m.btnDelete.PerformClick()
+                       Assert.Equal({"Alice", "Carol"}, dtEntryMember.Rows.Cast(Of DataRow).Select(Function(r) r("Name").ToString))
+                       m.dgvMember.CurrentCell = m.dgvMember(0, m.dgvMember.NewRowIndex)
+                       m.btnUp.PerformClick()
                        Assert.Equal({"Alice", "Carol"}, dtEntryMember.Rows.Cast(Of DataRow).Select(Function(r) r("Name").ToString))
                        m.btnUndo.PerformClick()
                        Assert.Equal({"Alice", "Bob"}, dtEntryMember.Rows.Cast(Of DataRow).Select(Function(r) r("Name").ToString))
