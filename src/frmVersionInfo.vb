@@ -84,6 +84,9 @@ Public Class frmVersionInfo
         meW = Me.Size.Width
         meH = Me.Size.Height
         'イメージキャンバスを用意する
+        ' ShowDialog hides the form without disposing it, so an earlier showing's canvas goes first.
+        If g IsNot Nothing Then g.Dispose()
+        If canvas IsNot Nothing Then canvas.Dispose()
         canvas = New Bitmap(meW, meH)
         ' This must run in Load, because Shown uses g and Load always fires first.
         g = Graphics.FromImage(canvas)
