@@ -19,7 +19,7 @@ Public Class frmSetting
     Const ERR_MSG_01 As String = "{0}が設定されていません。"
     Const ERR_MSG_02 As String = "{0}が重複しています。"
     ''' <summary>
-    ''' Rows are indexed 0 to 19, 20 in all. Loops that use 19 directly must agree with this.
+    ''' Rows are indexed 0 to 19, 20 in all.
     ''' </summary>
     Const CONTROL_MAX_COUNT As Integer = 19
 
@@ -409,7 +409,7 @@ Public Class frmSetting
 
         ' Rows 0 and 1 are never disabled. A row is enabled when its index is below the count: a
         ' count of 5 enables rows 0 to 4.
-        For j = 2 To 19
+        For j = 2 To CONTROL_MAX_COUNT
             If j < nudNinZuu.Value Then
                 lblNo(j).Enabled = True
                 cboUser(j).Enabled = True
@@ -535,7 +535,7 @@ Public Class frmSetting
     'クリアボタンの動作
     Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
         Dim i As Integer
-        For i = 0 To 19
+        For i = 0 To CONTROL_MAX_COUNT
             cboUser(i).SelectedIndex = -1
             cboUser(i).Text = Nothing
             fxlBelong(i).Text = Nothing
