@@ -31,8 +31,7 @@ Module declaration
     ''' <returns>パラメータのバイト数を返します</returns>
     Public Function GetByteTextLength(ByVal pValue As String) As Integer
         ' Counts Shift_JIS bytes, so full-width characters count 2 and ASCII characters count 1.
-        Dim myByteLen As Integer = System.Text.Encoding.GetEncoding(G_CONS_SHIFT_JIS).GetByteCount(pValue)
-        Return myByteLen
+        Return System.Text.Encoding.GetEncoding(G_CONS_SHIFT_JIS).GetByteCount(pValue)
     End Function
 
     ''' <summary>

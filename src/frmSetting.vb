@@ -256,8 +256,7 @@ Public Class frmSetting
 
             dtColorSet = ds.Tables("ColorSet")
 
-            Dim new_drows As DataRow() = ds.Tables("Setting").Select()
-            dRow = new_drows(0)
+            dRow = ds.Tables("Setting").Select()(0)
             With dRow
                 If .Table.Columns.Contains("Color") AndAlso Not .IsNull("Color") Then
                     ' The file stores the colour index one-based. A missing or null field leaves
@@ -665,7 +664,7 @@ Public Class frmSetting
             cd.SolidColorOnly = False
             cd.CustomColors = New Integer() {0, 16777215, 11119017, 4386, 3390463, 26367, 2228241, 16737945, 16711731, 2228224, 52224, 278528}
             If cd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Select Case pb.Name.ToString
+                Select Case pb.Name
                     Case "picBackColor"
                         gBackColor = cd.Color
                     Case "picForeColor"
@@ -895,8 +894,7 @@ Public Class frmSetting
             Next
         End If
 
-        Dim drows As DataRow() = ds.Tables("Setting").Select
-        dr = drows(0)
+        dr = ds.Tables("Setting").Select()(0)
 
         ' Missing columns are added first, so a file written with fewer fields still gains every
         ' setting.

@@ -218,7 +218,6 @@ Public Class frmVersionInfo
             ' If neither font is installed, FontInstallCheck still returns ＭＳ ゴシック.
             Dim FontNmJp As String = FontInstallCheck({"ＭＳ ゴシック", "Osaka"})
             Dim FontNmEUS As String = FontInstallCheck({"Times New Roman", "Times"})
-            Dim pathRegionRect() As Point = {New Point(10, 51), New Point(10, 50), New Point(269, 50)}
 
             'ロゴを描く
             .DrawString("Fast Buzz", New Font(FontNmHead, 24), Brushes.Black, 10, 10)
