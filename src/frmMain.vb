@@ -64,7 +64,7 @@ Public Class frmMain
     Private m_h, m_w As Integer
 
 
-    '$"Image"$
+    'Image
     Private canvas, canvasT, KekkaBmp, CursorBmp, NameBackUpBmp As Bitmap
     Private g, gT, gNb As Graphics
     Private fnt, fntN, fntB As Font
@@ -149,7 +149,7 @@ Public Class frmMain
         ' Mono maximizes only later, through the window manager, and not at all without one, so
         ' the screen's size is taken now for the drawing below.
         Bounds = Screen.FromControl(Me).Bounds
-        '$"Variables Set"$
+        'Variables Set
         pn = New Pen(gShadowColor, 1)
         br = New SolidBrush(gBackColor)
 
@@ -179,7 +179,7 @@ Public Class frmMain
         End With
         ia.SetColorMatrix(cm)
 
-        '$"タイトル"$
+        'タイトル
 
         m_TitleHeight = (m_h \ 7) * 1.5
         m_picHeight = (m_h - m_TitleHeight) \ 5
@@ -225,7 +225,7 @@ Public Class frmMain
 
     Private Sub frmMain_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
         Dim Pi As Integer
-        Dim cursor_bmp As Graphics
+        Dim gBmp As Graphics
 
         Dim SS As SizeF = g.MeasureString("順", fnt, m_w)
         m_JyunWidth = SS.Width
@@ -279,26 +279,26 @@ Public Class frmMain
         subDrawText(gT, "Time", 0, (m_TitleHeight - m_picHeight) \ 2)
         picTime.BackgroundImage = canvasT
 
-        '$"KEKKA & CURSOR"$
+        'KEKKA & CURSOR
         KekkaBmp = New Bitmap(m_picHeight * 2, m_picHeight)
-        cursor_bmp = Graphics.FromImage(KekkaBmp)
-        With cursor_bmp
+        gBmp = Graphics.FromImage(KekkaBmp)
+        With gBmp
             .TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             .SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             .CompositingMode = Drawing2D.CompositingMode.SourceOver
         End With
-        DrawMaru(cursor_bmp, New Point(0, 0), m_picHeight - 1)
-        DrawBatsu(cursor_bmp, New Point(m_picHeight, 0), m_picHeight - 1)
-        cursor_bmp.Dispose()
+        DrawMaru(gBmp, New Point(0, 0), m_picHeight - 1)
+        DrawBatsu(gBmp, New Point(m_picHeight, 0), m_picHeight - 1)
+        gBmp.Dispose()
 
         CursorBmp = New Bitmap(m_picHeight \ 5, m_picHeight \ 5)
-        cursor_bmp = Graphics.FromImage(CursorBmp)
-        With cursor_bmp
+        gBmp = Graphics.FromImage(CursorBmp)
+        With gBmp
             .TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             .SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             .CompositingMode = Drawing2D.CompositingMode.SourceOver
         End With
-        CreateCursor(cursor_bmp)
+        CreateCursor(gBmp)
 
         NameBackUpBmp = New Bitmap(m_NameWidth, m_picHeight)
         gNb = Graphics.FromImage(NameBackUpBmp)
@@ -307,7 +307,7 @@ Public Class frmMain
             .SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             .CompositingMode = Drawing2D.CompositingMode.SourceCopy
         End With
-        cursor_bmp.Dispose()
+        gBmp.Dispose()
         Me.Refresh()
     End Sub
     Private Sub DrawMaru(ByVal p_grp As Graphics, ByVal p_Point As Point, ByVal p_Diameter As Integer)
@@ -413,7 +413,7 @@ Public Class frmMain
     End Sub
 
 
-    '$"ボタンイベント"$
+    'ボタンイベント
     Private Sub ButtonPut(ByVal pIndex As Integer)
 
         ' Jyun is raised first, so qo fills from index 1 and index 0 stays unused.
@@ -454,7 +454,7 @@ Public Class frmMain
         subDrawText(gT, Format(qo(Jyun).Sa, G_CONS_TIME_FORMAT), 0, m_JyunTop(Jyun))
         picTime.Invalidate(New Rectangle(1, m_JyunTop(Jyun), m_TimeWidth, m_picHeight))
     End Sub
-    '$"採点(正解&不正解)"$
+    '採点(正解&不正解)
     Private Sub DrawKekka(ByVal pFlg As Boolean, Optional ByVal pSe As Integer = 0)
         Dim Jy As Integer
         Dim KekkaCnt As Integer = qo.Count(Function(qc) qc.Hantei)
@@ -505,7 +505,7 @@ Public Class frmMain
         End Select
 
     End Sub
-    '$"CURSOR ON/OFF"$
+    'CURSOR ON/OFF
     Private Sub CreateCursor(ByVal p_grp As Graphics)
         Dim sba As Integer
         Dim Cblush As New SolidBrush(Color.Yellow)

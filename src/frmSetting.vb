@@ -28,7 +28,7 @@ Public Class frmSetting
         Failed = 1
     End Enum
 
-    '[00]キー入力作業用配列
+    'キー入力作業用配列
     Dim KeyChara() As String = {"Enter", "Space", "1", "2", "3", "4", "5", "6", "7", "8", "9", "0", _
                                 "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z", _
                                 "-", "^", "\", "@", "[", ";", ":", "]", ",", ".", "/", "_", "←", "↑", "→", "↓", _
@@ -165,9 +165,9 @@ Public Class frmSetting
             TextRenderer.DrawText(g, "ハンデ(㍉秒)", fnt, New Point(cboHandi(0).Location.X, 34), .ForeColor, TextFormatFlags.NoPrefix)
         End With
 
-        '[01]set1
+        ' The frame around the player settings on the left.
         DrawShape(4, 3, 524, 494, 10)
-        '[02]Enter
+        ' The same frame in small, before lblNotice: what lies in such a frame is not saved.
         DrawShape(534, 481, 44, 15, 4)
     End Sub
 
@@ -398,7 +398,7 @@ Public Class frmSetting
         Return GenericResult.Success
     End Function
 
-    '[001]参加人数
+    '参加人数
     Private Sub nudNinZuu_Enter(sender As Object, e As EventArgs) Handles nudNinZuu.Enter
         ' Selects the text of the NumericUpDown's inner edit box, expected to be child control 1.
         CType(nudNinZuu.Controls(1), TextBox).SelectAll()
@@ -436,7 +436,7 @@ Public Class frmSetting
         Next
     End Sub
 
-    '[002]氏名(MaxLength)
+    '氏名(MaxLength)
     Private Sub cboUser_TextChanged(sender As Object, e As EventArgs)
         Dim idx As Integer = Array.IndexOf(cboUser, sender)
         Dim stIdx As Integer = cboUser(idx).SelectionStart
@@ -469,7 +469,7 @@ Public Class frmSetting
         End If
 
     End Sub
-    '[003]Key選択
+    'Key選択
     Private Sub cboUKey_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
         'テンキーのEnterキーを抑止
         Dim idx As Integer = Array.IndexOf(cboUKey, sender)
@@ -681,7 +681,7 @@ Public Class frmSetting
 
     End Sub
 
-    '[009]フォントリストのクリック(フォントサンプルの描画)
+    'フォントリストのクリック(フォントサンプルの描画)
     Private Sub lstFontList_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstFontList.SelectedIndexChanged
         gFontName = lstFontList.SelectedItem.ToString()
 
@@ -703,13 +703,13 @@ Public Class frmSetting
 
         fnt = New Font(gFontName, fntSize, FontStyle.Regular, GraphicsUnit.Pixel)
 
-        '[0002]影の描画
+        '影の描画
         Dim drawString As String = "Aa123日本語"
         If gIsShadow Then
             TextRenderer.DrawText(newGraphics, drawString, fnt, New Point(fntOff, fntOff), gShadowColor, TextFormatFlags.NoPrefix)
         End If
 
-        '[0003]文字の描画
+        '文字の描画
         TextRenderer.DrawText(newGraphics, drawString, fnt, New Point(0, 0), gForeColor, TextFormatFlags.NoPrefix)
 
         fnt.Dispose()
@@ -759,7 +759,7 @@ Public Class frmSetting
 
     End Sub
 
-    '[006]影の表示
+    '影の表示
     Private Sub chkShadow_CheckedChanged(sender As Object, e As EventArgs) Handles chkShadow.CheckedChanged
         gIsShadow = chkShadow.Checked
 
