@@ -79,7 +79,7 @@ Public Class frmMain
     Private SoundBuffer2(My.Resources.Se2.Length) As Byte
     Private SoundBuffer3(My.Resources.Se3.Length) As Byte
     Private SoundBuffer4(My.Resources.Se4.Length) As Byte
-    Private SoundPins As Runtime.InteropServices.GCHandle()
+    Private SoundPins As GCHandle()
 
 
     Private Sub frmMain_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
@@ -201,7 +201,7 @@ Public Class frmMain
         My.Resources.Se2.Read(SoundBuffer2, 0, SoundBuffer2.Length)
         My.Resources.Se3.Read(SoundBuffer3, 0, SoundBuffer3.Length)
         My.Resources.Se4.Read(SoundBuffer4, 0, SoundBuffer4.Length)
-        SoundPins = {SoundBuffer1, SoundBuffer2, SoundBuffer3, SoundBuffer4}.Select(Function(b) Runtime.InteropServices.GCHandle.Alloc(b, Runtime.InteropServices.GCHandleType.Pinned)).ToArray()
+        SoundPins = {SoundBuffer1, SoundBuffer2, SoundBuffer3, SoundBuffer4}.Select(Function(b) GCHandle.Alloc(b, GCHandleType.Pinned)).ToArray()
 
 
         '表示人数は最大5人
@@ -387,7 +387,7 @@ Public Class frmMain
         CursorBmp.Dispose()
         gNb.Dispose()
         NameBackUpBmp.Dispose()
-        For Each pin As Runtime.InteropServices.GCHandle In SoundPins
+        For Each pin As GCHandle In SoundPins
             pin.Free()
         Next
 

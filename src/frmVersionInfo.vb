@@ -57,11 +57,11 @@ Public Class frmVersionInfo
     '*  0:                              約x00ms
     '-
     Private meW As Integer
+    Private meH As Integer
     ''' <summary>
     ''' The bitmap and its Graphics stay open for the form's lifetime, because Shown draws on them
     ''' after Load.
     ''' </summary>
-    Private meH As Integer
     Private canvas As Bitmap
     Private g As Graphics
     Private Sub frmVersionInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
